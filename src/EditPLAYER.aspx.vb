@@ -119,7 +119,7 @@ Public Class EditPLAYER
             New OracleParameter("p_pname", pname.Text), _
             New OracleParameter("p_tall", tall.Text), _
             New OracleParameter("p_weight", weight.Text), _
-            New OracleParameter("p_birthday", Left(birthday.Text, 9)), _
+            New OracleParameter("p_birthday", Left(birthday.Text, 10)), _
             New OracleParameter("p_location", location.Text), _
             New OracleParameter("p_tname", tname.Text), _
             New OracleParameter("p_pid", CStr(DataGrid1.DataKeys(e.Item.ItemIndex)))})

@@ -121,9 +121,7 @@ Public Class WebForm1
         Dim st As String
         st = Match_List.DataKeys(ind)
         If e.CommandName = "scorebox" Then
-            ' fname is sent inside single quotes, so ScoreBox.aspx receives the quotes as part of
-            ' the value.
-            Response.Redirect("ScoreBox.aspx?fname='" + st + "'&playdate=" & t)
+            Response.Redirect("ScoreBox.aspx?fname=" + st + "&playdate=" & t)
 
         End If
 

@@ -52,7 +52,7 @@ Public Class WebForm2
             ds = Create_dataset(sql, "Perform")
             Dim dcGame As New DataColumn("Game")
             ds.Tables(0).Columns.Add(dcGame)
-            Dim dcEFF As New DataColumn("EFF")
+            Dim dcEFF As New DataColumn("EFF", GetType(Double))
             ds.Tables(0).Columns.Add(dcEFF)
 
             Dim cn As New OracleConnection
