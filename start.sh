@@ -22,7 +22,9 @@ http {
     server {
         listen 127.0.0.1:$port;
         root $root/src;
-        index WebForm1.aspx;
+        location = / {
+            return 302 /WebForm1.aspx;
+        }
         location / {
             fastcgi_pass 127.0.0.1:$((port + 1000));
             include /etc/nginx/fastcgi_params;

@@ -8,7 +8,7 @@ pg_ctlcluster 15 main status >/dev/null || pg_ctlcluster 15 main start
 su postgres -c "dropdb --if-exists --force league"
 PORT=$port bash "$root/start.sh" &
 site=$!
-trap 'kill $site; wait $site || true' EXIT
+trap 'kill $site; wait $site || true; su postgres -c "dropdb --force league"' EXIT
 until curl -s -o /dev/null "http://127.0.0.1:$port/admin_manage.aspx"; do
     kill -0 $site
     sleep 1
