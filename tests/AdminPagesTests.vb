@@ -3,10 +3,7 @@ Public Class AdminPagesTests
     <Fact>
     Public Sub SignInTakesOnlyAdminAndItsPasswordToTheMenu()
         Dim b As New Browser
-        b.Open("admin_login.aspx")
-        b.Fields("TextBox1") = "admin"
-        b.Fields("TextBox2") = "12345"
-        b.Click("login_btn")
+        b.Submit("admin_login.aspx", "login_btn", "TextBox1", "admin", "TextBox2", "12345")
         Assert.EndsWith("/admin_login.aspx", b.Url.AbsolutePath)
         b.Fields("TextBox2") = "1234"
         b.Click("login_btn")
@@ -19,12 +16,8 @@ Public Class AdminPagesTests
     <Fact>
     Public Sub AddedTeamShowsAmongTheTeamsAndTakesItsField()
         Dim b As New Browser
-        b.Open("addTeam.aspx")
-        b.Fields("DropDownList1") = "Lakeview"
-        b.Fields("DropDownList2") = "South"
-        b.Fields("TextBox1") = "Lions"
-        b.Fields("TextBox2") = "2023-08-01"
-        b.Click("Button1")
+        b.Submit("addTeam.aspx", "Button1", "DropDownList1", "Lakeview", "DropDownList2", "South",
+                 "TextBox1", "Lions", "TextBox2", "2023-08-01")
         Assert.Contains("Add Team Data Success!!", b.Html)
         b.Open("SortedTeam_Stats.aspx")
         Assert.Equal({"Lions", "0", "0", "0"}, b.Table("DataGrid1").Single(Function(row) row(0) = "Lions").Take(4))
@@ -35,31 +28,18 @@ Public Class AdminPagesTests
     <Fact>
     Public Sub AddTeamShowsTheDatabaseMessageForABadDate()
         Dim b As New Browser
-        b.Open("addTeam.aspx")
-        b.Fields("TextBox1") = "Tigers"
-        b.Fields("TextBox2") = "someday"
-        b.Click("Button1")
+        b.Submit("addTeam.aspx", "Button1", "TextBox1", "Tigers", "TextBox2", "someday")
         Assert.Matches("<span id=""msg"">[^<]*invalid value", b.Html)
     End Sub
 
     <Fact>
     Public Sub AddedPlayerCanBeLookedUpWithTheNextId()
         Dim b As New Browser
-        b.Open("addplayer.aspx")
-        b.Fields("TextBox2") = "Ivy Park"
-        b.Fields("TextBox3") = "21"
-        b.Fields("TextBox4") = "176"
-        b.Fields("TextBox5") = "68"
-        b.Fields("TextBox6") = "2003-04-05"
-        b.Fields("TextBox7") = "Yilan"
-        b.Fields("DropDownList1") = "Eagles"
-        b.Fields("DropDownList2") = "Forward"
-        b.Click("Button1")
+        b.Submit("addplayer.aspx", "Button1", "TextBox2", "Ivy O'Neil", "TextBox3", "21", "TextBox4", "176", "TextBox5", "68",
+                 "TextBox6", "2003-04-05", "TextBox7", "Yilan", "DropDownList1", "Eagles", "DropDownList2", "Forward")
         Assert.Contains("Add Player's data Success!!", b.Html)
-        b.Open("Query_Player.aspx")
-        b.Fields("player_name") = "Ivy Park"
-        b.Click("Button1")
-        Assert.Contains("ID: 103", b.Html)
+        b.Submit("Query_Player.aspx", "Button1", "player_name", "Ivy O'Neil")
+        Assert.Contains("ID: 104", b.Html)
         Assert.Contains("Birthday: 2003-04-05", b.Html)
         Assert.Contains("Team: Eagles", b.Html)
     End Sub
@@ -67,12 +47,7 @@ Public Class AdminPagesTests
     <Fact>
     Public Sub AddedMatchShowsUnderItsDate()
         Dim b As New Browser
-        b.Open("WebForm5.aspx")
-        b.Fields("DropDownList1") = "Summit"
-        b.Fields("TextBox2") = "2024-03-02"
-        b.Fields("TextBox5") = "Comets"
-        b.Fields("TextBox6") = "Rockets"
-        b.Click("Button1")
+        b.Submit("WebForm5.aspx", "Button1", "DropDownList1", "Summit", "TextBox2", "2024-03-02", "TextBox5", "Comets", "TextBox6", "Rockets")
         b.Open("WebForm1.aspx")
         b.Fields("DropDownList1") = "2024-03-02 12:00:00 AM"
         b.PostBack("DropDownList1")
@@ -82,9 +57,7 @@ Public Class AdminPagesTests
     <Fact>
     Public Sub EditedPlayerKeepsTheNewValuesThenIsDeleted()
         Dim b As New Browser
-        b.Open("EditPLAYER.aspx")
-        b.Fields("player_name") = "Tess Editor"
-        b.Click("Button1")
+        b.Submit("EditPLAYER.aspx", "Button1", "player_name", "Tess Editor")
         b.Follow("Edit")
         Dim boxes As List(Of String) = b.Fields.Keys.Where(Function(name) name.StartsWith("DataGrid1")).ToList()
         b.Fields(boxes(1)) = "31"
@@ -100,9 +73,7 @@ Public Class AdminPagesTests
     <Fact>
     Public Sub EditedGameKeepsTheNewValuesThenIsDeleted()
         Dim b As New Browser
-        b.Open("EDITPerformance.aspx")
-        b.Fields("player_name") = "Perry Former"
-        b.Click("Button1")
+        b.Submit("EDITPerformance.aspx", "Button1", "player_name", "Perry Former")
         Assert.DoesNotContain(">Delete<", b.Html)
         b.Follow("Edit")
         Dim boxes As List(Of String) = b.Fields.Keys.Where(Function(name) name.StartsWith("DataGrid1")).ToList()

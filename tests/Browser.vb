@@ -14,6 +14,15 @@ Public Class Browser
         Load(client.GetAsync(New Uri(Site, page)).Result)
     End Sub
 
+    ''' <summary>Opens the page, fills in the named fields and clicks the button.</summary>
+    Public Sub Submit(ByVal page As String, ByVal button As String, ByVal ParamArray namesAndValues() As String)
+        Open(page)
+        For i As Integer = 0 To namesAndValues.Length - 1 Step 2
+            Fields(namesAndValues(i)) = namesAndValues(i + 1)
+        Next
+        Click(button)
+    End Sub
+
     Public Sub Click(ByVal button As String)
         Fields(button) = "1"
         PostBack("")

@@ -31,6 +31,7 @@ Public Class PublicPagesTests
         b.Open("WebForm2.aspx")
         Dim rows As List(Of String()) = b.Table("DataGrid1").Skip(1).ToList()
         Assert.Equal({"Adam Lee", "Bears", "2", "34.5"}, rows(0).Skip(1))
+        Assert.DoesNotContain(rows, Function(row) row(1) = "Sam Bench")
         Dim eff As List(Of Double) = rows.Select(Function(row) Double.Parse(row(4))).ToList()
         Assert.Contains(9.5, eff)
         Assert.Equal(eff.OrderByDescending(Function(x) x), eff)
@@ -51,9 +52,7 @@ Public Class PublicPagesTests
     <Fact>
     Public Sub PlayerLookUpShowsTheProfile()
         Dim b As New Browser
-        b.Open("Query_Player.aspx")
-        b.Fields("player_name") = "Adam Lee"
-        b.Click("Button1")
+        b.Submit("Query_Player.aspx", "Button1", "player_name", "Adam Lee")
         Assert.Contains("Age: 24", b.Html)
         Assert.Contains("Birthday: 2000-01-15", b.Html)
     End Sub
@@ -61,9 +60,7 @@ Public Class PublicPagesTests
     <Fact>
     Public Sub PerformanceLookUpShowsEachGame()
         Dim b As New Browser
-        b.Open("Query_Player_Performance.aspx")
-        b.Fields("player_name") = "Adam Lee"
-        b.Click("Button1")
+        b.Submit("Query_Player_Performance.aspx", "Button1", "player_name", "Adam Lee")
         Assert.Contains("2024-01-06 at Eastdome as Point Guard:", b.Html)
         Assert.Contains("2024-01-27 at Riverside as Point Guard:", b.Html)
     End Sub
@@ -79,9 +76,7 @@ Public Class PublicPagesTests
     Public Sub LookUpsOfAMissingNameShowEmptyLists()
         Dim b As New Browser
         For Each page As String In {"Query_Player.aspx", "Query_Player_Performance.aspx"}
-            b.Open(page)
-            b.Fields("player_name") = "Nobody Here"
-            b.Click("Button1")
+            b.Submit(page, "Button1", "player_name", "Nobody Here")
             Assert.DoesNotContain("<td>", b.Html)
         Next
     End Sub
