@@ -84,6 +84,6 @@ Public Class AdminPagesTests
         Assert.Equal("9", row(24))
         b.Follow("Edit")
         b.Follow("Delete")
-        Assert.DoesNotContain(b.Table("DataGrid1"), Function(r) r.Contains("Perry Former"))
+        Assert.DoesNotContain("Tester", b.Html)
     End Sub
 End Class
