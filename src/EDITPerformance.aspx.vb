@@ -113,7 +113,7 @@ Public Class EDITPerformance
         Response.Write(str)
         Edit_Data(str, Left(playdate.Text, 10), ftm.Text, fta.Text, threepta2.Text, threeptm.Text,
                   fga.Text, fgm.Text, pf.Text, blk.Text, st.Text, turnover.Text, ast.Text, reb.Text, oreb.Text,
-                  Me.DataGrid1.DataKeys(e.Item.ItemIndex) & "", rname.Text)
+                  Format(Me.DataGrid1.DataKeys(e.Item.ItemIndex), "yyyy-MM-dd"), rname.Text)
 
         DataGrid1.EditItemIndex = -1
 
@@ -156,7 +156,7 @@ Public Class EDITPerformance
         Dim str As String
         str = "DELETE FROM PERFORM WHERE PLAYDATE=to_date(:playkey,'yyyy-mm-dd') AND RNAME = :rname"
         Response.Write(str)
-        Edit_Data(str, Me.DataGrid1.DataKeys(H.Item.ItemIndex) & "", rname.Text)
+        Edit_Data(str, Format(Me.DataGrid1.DataKeys(H.Item.ItemIndex), "yyyy-MM-dd"), rname.Text)
         DataGrid1.EditItemIndex = -1
 
         Dim sqlcon As String = "Data Source=oradb.example;User Id=<db-user>;Password=<db-password>"
@@ -193,7 +193,10 @@ Public Class EDITPerformance
         For i As Integer = 0 To values.Length - 1
             ocmd.Parameters.Add(New Oracle.DataAccess.Client.OracleParameter("p" & i, values(i)))
         Next
-        ocmd.ExecuteNonQuery()
-        conn.Close()
+        Try
+            ocmd.ExecuteNonQuery()
+        Finally
+            conn.Close()
+        End Try
     End Sub
 End Class

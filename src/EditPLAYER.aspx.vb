@@ -253,9 +253,11 @@ Public Class EditPLAYER
         For Each parameter In parameters
             objCmd.Parameters.Add(parameter)
         Next
-        objCmd.ExecuteNonQuery()
-
-        objConnection.Close()
+        Try
+            objCmd.ExecuteNonQuery()
+        Finally
+            objConnection.Close()
+        End Try
 
     End Sub
 End Class

@@ -21,7 +21,7 @@ Public Class ScoreBox
     Protected WithEvents Label3 As System.Web.UI.WebControls.Label
 
     'WebSerive 物件
-    Protected Shared wsclient As ODPService
+    Protected wsclient As ODPService
 
 #Region " Web Form 設計器產生的程式碼 "
 
@@ -100,9 +100,9 @@ Public Class ScoreBox
         dstPerfrom = Create_dataset(selPerform, "Perform", New OracleParameter("fname", FNAME), New OracleParameter("playdate", PLAYDATE))
         Dim NewColumn As DataColumn
         Dim NewRow As DataRow
-        ' Row 0 must exist; if no performance matches the game, this throws before either grid is
-        ' bound. Every row carries the same TNAME because of the join.
-        Label1.Text = dstPerfrom.Tables(0).Rows(j).Item("TNAME")
+        ' Every row carries the same TNAME because of the join. A game with no performance rows
+        ' leaves the label empty and shows only the TOTAL row.
+        If dstPerfrom.Tables(0).Rows.Count > 0 Then Label1.Text = dstPerfrom.Tables(0).Rows(j).Item("TNAME")
 
         ' PTS is not a database column, so it is added here and filled for every player row in the
         ' loop.
@@ -189,8 +189,8 @@ Public Class ScoreBox
         Dim NewColumn2 As DataColumn
         Dim NewRow2 As DataRow
 
-        ' As for the winner, at least one row is required here.
-        Label2.Text = dstPerfrom2.Tables(0).Rows(k).Item("TNAME")
+        ' As for the winner, the label stays empty when there is no row.
+        If dstPerfrom2.Tables(0).Rows.Count > 0 Then Label2.Text = dstPerfrom2.Tables(0).Rows(k).Item("TNAME")
 
         NewColumn2 = New DataColumn("PTS")
         dstPerfrom2.Tables(0).Columns.Add(NewColumn2)
@@ -269,9 +269,12 @@ Public Class ScoreBox
             Ader.SelectCommand.Parameters.Add(Param)
         Next
         ' The single table is filled under TabName; callers read it back as Tables(0).
-        Ader.Fill(myDataSet, TabName)
-        Create_dataset = myDataSet
-        ' 關閉資料連結
-        MyConnection.Close()
+        Try
+            Ader.Fill(myDataSet, TabName)
+            Create_dataset = myDataSet
+        Finally
+            ' 關閉資料連結
+            MyConnection.Close()
+        End Try
     End Function
 End Class

@@ -3,10 +3,9 @@ Public Class SortedTeam_Stats
     Inherits System.Web.UI.Page
 
     ''' <summary>
-    ''' Shared means one instance is used by every request of this page, and Page_Init replaces it
-    ''' on each request.
+    ''' Each request has its own instance, made in Page_Init.
     ''' </summary>
-    Protected Shared wsclient As ODPService
+    Protected wsclient As ODPService
 #Region " Web Form Designer Generated Code "
 
     'This call is required by the Web Form Designer.
@@ -105,11 +104,12 @@ Public Class SortedTeam_Stats
             Dim StDifGdc As DataColumn = New DataColumn("SPGDIFF")
             ParaDataSet.Tables(0).Columns.Add(StDifGdc)
             Try
-                ' If this fails, the message is written and the page continues with con1 unopened.
+                ' If this fails, the message is written and the statistics are not computed.
                 wsclient.OpenConnection("DB_USER", "DB_PASSWORD", "DB_SID")
                 con1 = wsclient.Connection()
             Catch ex As Exception
                 Response.Write("Fatal Error: Unable to contact the Web Service or Database")
+                Exit Sub
             End Try
             Dim OnBench As Integer
             OnBench = 0

@@ -55,9 +55,9 @@ Public Class WebForm1
             objConn.Open()
 
             DropDownList1.DataSource = myDataTable
-            DropDownList1.DataSource = myDataTable.Tables(0)
-            ' Text and value are both the playdate of one MATCH row. A date shared by several
-            ' matches appears once per match.
+            ' Text and value are both a playdate of MATCH, each date once however many matches
+            ' share it.
+            DropDownList1.DataSource = myDataTable.Tables(0).DefaultView.ToTable(True, "PLAYDATE")
             DropDownList1.DataTextField = myDataTable.Tables(0).Columns("playdate").ColumnName.ToString
             DropDownList1.DataValueField = myDataTable.Tables(0).Columns("playdate").ColumnName.ToString
             DropDownList1.DataBind()
@@ -72,11 +72,10 @@ Public Class WebForm1
         strConn = "Data Source=cudbsid;User Id=db_09;Password=<password>"
         objConn = New OracleConnection
         objConn.ConnectionString = strConn
-        ' The selected text is converted to DateTime and then back to text inside the query. That
-        ' text must read as yyyy-mm-dd for to_date.
+        ' The selected text is converted to DateTime and then back to yyyy-mm-dd text for to_date.
         Dim t As DateTime = DropDownList1.SelectedItem.Text
 
-        myAdapter = New OracleDataAdapter("Select * From Match where Match.Playdate = to_date( '" & t & "','yyyy-mm-dd') ", objConn)
+        myAdapter = New OracleDataAdapter("Select * From Match where Match.Playdate = to_date( '" & t.ToString("yyyy-MM-dd") & "','yyyy-mm-dd') ", objConn)
 
         myDataTable = New DataTable
         myAdapter.Fill(myDataTable)
@@ -105,7 +104,7 @@ Public Class WebForm1
 
         ' The list is bound again so DataKeys holds the rows for the current date before the
         ' clicked position is looked up.
-        myAdapter = New OracleDataAdapter("Select * From Match where Match.Playdate = to_date( '" & t & "','yyyy-mm-dd') ", objConn)
+        myAdapter = New OracleDataAdapter("Select * From Match where Match.Playdate = to_date( '" & t.ToString("yyyy-MM-dd") & "','yyyy-mm-dd') ", objConn)
 
         myDataTable = New DataTable
         myAdapter.Fill(myDataTable)
@@ -121,7 +120,7 @@ Public Class WebForm1
         Dim st As String
         st = Match_List.DataKeys(ind)
         If e.CommandName = "scorebox" Then
-            Response.Redirect("ScoreBox.aspx?fname=" + st + "&playdate=" & t)
+            Response.Redirect("ScoreBox.aspx?fname=" + st + "&playdate=" & t.ToString("yyyy-MM-dd"))
 
         End If
 

@@ -7,7 +7,7 @@ Public Class WebForm2
     Protected WithEvents HyperLink2 As System.Web.UI.WebControls.HyperLink
     Protected WithEvents HyperLink1 As System.Web.UI.WebControls.HyperLink
     Protected WithEvents DataGrid1 As System.Web.UI.WebControls.DataGrid
-    Protected Shared wsclient As ODPService
+    Protected wsclient As ODPService
 #Region " Web Form Designer Generated Code "
     'This call is required by the Web Form Designer.
     <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
@@ -61,6 +61,7 @@ Public Class WebForm2
                 cn = wsclient.Connection
             Catch ex As Exception
                 Response.Write("Fatal Error: Unable to contact the Web Service or Database")
+                Exit Sub
             End Try
 
             For Each dr As DataRow In ds.Tables(0).Rows
@@ -87,11 +88,12 @@ Public Class WebForm2
                     ' EFF is the only running total across the player's games; the other counters
                     ' are overwritten on every row. Example: FTM 2, THREEPTM 1, FGM 3 gives Pts =
                     ' 2 + 3 + 6 = 11.
-                    EFF = EFF + (Pts + REB + AST + ST + BLK - (FGA - FGM) + (FTA - FTM) + Turnover)
+                    EFF = EFF + (Pts + REB + AST + ST + BLK - (FGA - FGM) - (FTA - FTM) - Turnover)
 
                     Game = Game + 1
 
                 End While
+                reader.Close()
                 ' The query is run again only to test whether the player has any Perform rows, so
                 ' that Game is at least 1 before dividing.
                 reader = cmd.ExecuteReader
@@ -105,6 +107,7 @@ Public Class WebForm2
                     ' it from the grid.
                     ds.Tables(0).Rows(i).Delete()
                 End If
+                reader.Close()
                 ' Advanced for every row, including deleted ones, to keep indexing in step.
                 i = i + 1
                 FTM = 0
@@ -122,6 +125,7 @@ Public Class WebForm2
                 ' Reset so the next player's total starts from zero.
                 EFF = 0
             Next
+            wsclient.closeConnection()
 
             Dim DV As DataView = New DataView(ds.Tables(0))
             DV.Sort = " EFF DESC"

@@ -23,7 +23,7 @@ Public Class WebForm5
     Protected WithEvents DropDownList1 As System.Web.UI.WebControls.DropDownList
 
     'WebSerive 物件
-    Protected Shared wsclient As ODPService
+    Protected wsclient As ODPService
 
 #Region " Web Form 設計器產生的程式碼 "
 
@@ -48,6 +48,8 @@ Public Class WebForm5
     Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim selField As String
         Dim myConnection As New OracleConnection()
+        ' The courts are listed on the first request; a postback keeps them through view state.
+        If IsPostBack Then Exit Sub
         Try
             ' The service opens the connection with these credentials; Connection() returns it for
             ' the court query below.
@@ -55,6 +57,7 @@ Public Class WebForm5
             myConnection = wsclient.Connection()
         Catch ex As Exception
             Response.Write("Fatal Error: Unable to contact the Web Service or Database")
+            Exit Sub
         End Try
 
         selField = "Select FNAME  From  Field "
@@ -69,6 +72,7 @@ Public Class WebForm5
 
         End While
         dr.Close()
+        wsclient.closeConnection()
 
     End Sub
 
@@ -116,7 +120,10 @@ Public Class WebForm5
         For Each Param In Params
             myCommand.Parameters.Add(Param)
         Next
-        myCommand.ExecuteNonQuery()
-        myConnection.Close()
+        Try
+            myCommand.ExecuteNonQuery()
+        Finally
+            myConnection.Close()
+        End Try
     End Sub
 End Class

@@ -2,9 +2,9 @@ Public Class addTeam
     Inherits System.Web.UI.Page
 
     ''' <summary>
-    ''' Shared, so one client is held for every request to this page; each Page_Init replaces it.
+    ''' One client for each request, made in Page_Init.
     ''' </summary>
-    Protected Shared wsclient As WebApplication1.ODPService
+    Protected wsclient As WebApplication1.ODPService
 #Region " Web Form Designer Generated Code "
 
     'This call is required by the Web Form Designer.
@@ -25,6 +25,8 @@ Public Class addTeam
         Dim conn As New Oracle.DataAccess.Client.OracleConnection()
         Dim cmd As Oracle.DataAccess.Client.OracleCommand
         Dim dr As Oracle.DataAccess.Client.OracleDataReader
+        ' The lists are filled on the first request; a postback keeps them through view state.
+        If IsPostBack Then Exit Sub
 
         Try
 
@@ -33,12 +35,13 @@ Public Class addTeam
             conn = wsclient.Connection()
         Catch ex As Exception
             Response.Write("Fatal Error: Unable to contact the Web Service or Database")
+            Exit Sub
         End Try
 
         Dim SqlStr As String
-        ' Lists only fields no team uses yet. With NOT IN, a single NULL FNAME in Team makes the
-        ' subquery match nothing, so the list would be empty.
-        SqlStr = "Select Field.FNAME " & " From " & " Field " & " Where " & "Field.FNAME Not In (Select FNAME From Team) "
+        ' Lists only fields no team uses yet. Teams with no field are left out of the subquery,
+        ' since with NOT IN a single NULL FNAME would make it match nothing.
+        SqlStr = "Select Field.FNAME " & " From " & " Field " & " Where " & "Field.FNAME Not In (Select FNAME From Team Where FNAME Is Not Null) "
         cmd = New Oracle.DataAccess.Client.OracleCommand(SqlStr, conn)
         dr = cmd.ExecuteReader()
         Do While dr.Read()
@@ -103,9 +106,11 @@ Public Class addTeam
         conn = New Oracle.DataAccess.Client.OracleConnection(ConnStr)
         conn.Open()
         command = New Oracle.DataAccess.Client.OracleCommand(SQLcmd, conn)
-        command.ExecuteNonQuery()
-
-        conn.Close()
+        Try
+            command.ExecuteNonQuery()
+        Finally
+            conn.Close()
+        End Try
 
     End Sub '--End sub "Edit_Data"--
 
@@ -123,9 +128,11 @@ Public Class addTeam
         For Each p As Oracle.DataAccess.Client.OracleParameter In parameters
             command.Parameters.Add(p)
         Next
-        command.ExecuteNonQuery()
-
-        conn.Close()
+        Try
+            command.ExecuteNonQuery()
+        Finally
+            conn.Close()
+        End Try
 
     End Sub
 

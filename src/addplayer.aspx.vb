@@ -5,7 +5,7 @@ Imports Oracle.DataAccess.Client
 Public Class addplayer
     Inherits System.Web.UI.Page
 
-    Protected Shared wsclient As ODPService
+    Protected wsclient As ODPService
     Protected WithEvents Label1 As System.Web.UI.WebControls.Label
     Protected WithEvents Label2 As System.Web.UI.WebControls.Label
     Protected WithEvents Label3 As System.Web.UI.WebControls.Label
@@ -57,16 +57,20 @@ Public Class addplayer
             mycnn = wsclient.Connection()
         Catch myex As Exception
             Response.Write("Fatal Error: Unable to contact the Web Service or Database")
+            Exit Sub
         End Try
 
         Dim SQLcmd As String = "Select TNAME  From  TEAM "
         Dim dr As OracleDataReader
-        Dim mycmd As OracleCommand = New OracleCommand(SQLcmd, mycnn)
-        dr = mycmd.ExecuteReader()
-        While dr.Read()
-            DropDownList1.Items.Add(dr("TNAME"))
-        End While
-        dr.Close()
+        ' The team list is filled on the first request; a postback keeps it through view state.
+        If Not IsPostBack Then
+            Dim mycmd As OracleCommand = New OracleCommand(SQLcmd, mycnn)
+            dr = mycmd.ExecuteReader()
+            While dr.Read()
+                DropDownList1.Items.Add(dr("TNAME"))
+            End While
+            dr.Close()
+        End If
 
         ' ---- Get the max(pid)
         SQLcmd = "Select Pid From Player Order by Pid DESC "
@@ -118,8 +122,11 @@ Public Class addplayer
         dbcn = New OracleConnection(cnstr)
         dbcn.Open()
         cmd = New OracleCommand(SQLcmd, dbcn)
-        cmd.ExecuteNonQuery()
-        dbcn.Close()
+        Try
+            cmd.ExecuteNonQuery()
+        Finally
+            dbcn.Close()
+        End Try
     End Sub
     Function Create_dataset(ByVal SQLcmd As String, ByVal TabName As String) As DataSet
         Dim cnstr As String

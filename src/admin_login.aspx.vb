@@ -34,7 +34,7 @@ Public Class admin_login
         Session("admin") = admin
         Session("admin_pwd") = admin_pwd
 
-        If StrComp(admin, "admin") = 0 And StrComp(admin_pwd, "1234") = 0 Then
+        If StrComp(admin, ConfigurationManager.AppSettings("AdminAccount")) = 0 And StrComp(admin_pwd, ConfigurationManager.AppSettings("AdminPassword")) = 0 Then
             Response.Redirect("admin_manage.aspx")
         End If
     End Sub

@@ -19,6 +19,7 @@ Public Class AdminPagesTests
         b.Submit("addTeam.aspx", "Button1", "DropDownList1", "Lakeview", "DropDownList2", "South",
                  "TextBox1", "Lions", "TextBox2", "2023-08-01")
         Assert.Contains("Add Team Data Success!!", b.Html)
+        Assert.Single(Regex.Matches(b.Html, ">North<"))
         b.Open("SortedTeam_Stats.aspx")
         Assert.Equal({"Lions", "0", "0", "0"}, b.Table("DataGrid1").Single(Function(row) row(0) = "Lions").Take(4))
         b.Open("addTeam.aspx")
@@ -38,6 +39,7 @@ Public Class AdminPagesTests
         b.Submit("addplayer.aspx", "Button1", "TextBox2", "Ivy O'Neil", "TextBox3", "21", "TextBox4", "176", "TextBox5", "68",
                  "TextBox6", "2003-04-05", "TextBox7", "Yilan", "DropDownList1", "Eagles", "DropDownList2", "Forward")
         Assert.Contains("Add Player's data Success!!", b.Html)
+        Assert.Single(Regex.Matches(b.Html, ">Eagles<"))
         b.Submit("Query_Player.aspx", "Button1", "player_name", "Ivy O'Neil")
         Assert.Contains("ID: 104", b.Html)
         Assert.Contains("Birthday: 2003-04-05", b.Html)
@@ -48,6 +50,7 @@ Public Class AdminPagesTests
     Public Sub AddedMatchShowsUnderItsDate()
         Dim b As New Browser
         b.Submit("WebForm5.aspx", "Button1", "DropDownList1", "Summit", "TextBox2", "2024-03-02", "TextBox5", "Comets", "TextBox6", "Rockets")
+        Assert.Single(Regex.Matches(b.Html, ">Summit<"))
         b.Open("WebForm1.aspx")
         b.Fields("DropDownList1") = "2024-03-02 12:00:00 AM"
         b.PostBack("DropDownList1")

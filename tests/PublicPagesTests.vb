@@ -23,6 +23,8 @@ Public Class PublicPagesTests
         Assert.Equal({"TOTAL", "", "36"}, winner.Last().Skip(17))
         Assert.Equal("12", winner.Last()(15))
         Assert.Equal({"TOTAL", "", "28"}, b.Table("DataGrid2").Last().Skip(17))
+        b.Open("ScoreBox.aspx?fname=Lakeview&playdate=2024-02-03")
+        Assert.Equal({"TOTAL", "", "0"}, b.Table("DataGrid1").Last().Skip(17))
     End Sub
 
     <Fact>
@@ -30,10 +32,10 @@ Public Class PublicPagesTests
         Dim b As New Browser
         b.Open("WebForm2.aspx")
         Dim rows As List(Of String()) = b.Table("DataGrid1").Skip(1).ToList()
-        Assert.Equal({"Adam Lee", "Bears", "2", "34.5"}, rows(0).Skip(1))
+        Assert.Equal({"Adam Lee", "Bears", "2", "28.5"}, rows(0).Skip(1))
         Assert.DoesNotContain(rows, Function(row) row(1) = "Sam Bench")
         Dim eff As List(Of Double) = rows.Select(Function(row) Double.Parse(row(4))).ToList()
-        Assert.Contains(9.5, eff)
+        Assert.Contains(5.5, eff)
         Assert.Equal(eff.OrderByDescending(Function(x) x), eff)
     End Sub
 
