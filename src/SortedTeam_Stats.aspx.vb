@@ -47,12 +47,12 @@ Public Class SortedTeam_Stats
         ' All statistics are computed only on the first request. Button1_Click does not rebind, so
         ' the grids keep their rows across postbacks through view state.
         If Not Page.IsPostBack Then
-            Dim WPGHME As Integer
-            Dim Ctr1, Ctr3, Ctr5, Ctr7, Ctr9 As Integer
-            Dim AstCtr, Ctr13, Ctr15, Ctr17 As Integer
-            Dim PPGHME, ctr11 As Integer
-            WPGHME = 0 : Ctr1 = 0 : Ctr5 = 0 : Ctr3 = 0 : Ctr9 = 0 : Ctr7 = 0
-            AstCtr = 0 : Ctr13 = 0 : Ctr15 = 0 : Ctr17 = 0 : PPGHME = 0 : ctr11 = 0
+            Dim FTM As Integer
+            Dim FTA, THREEPTA, THREEPTM, FGA, FGM As Integer
+            Dim AST, REB, BLK, ST As Integer
+            Dim PTS, ctr11 As Integer
+            FTM = 0 : FTA = 0 : THREEPTM = 0 : THREEPTA = 0 : FGM = 0 : FGA = 0
+            AST = 0 : REB = 0 : BLK = 0 : ST = 0 : PTS = 0 : ctr11 = 0
             Dim TCommand As String = "Select TNAME From Team"
             Dim ParaDataSet As New DataSet
             ' The team list comes through its own connection in Create_dataset, separate from the
@@ -111,31 +111,31 @@ Public Class SortedTeam_Stats
                 Response.Write("Fatal Error: Unable to contact the Web Service or Database")
                 Exit Sub
             End Try
-            Dim OnBench As Integer
-            OnBench = 0
+            Dim Games As Integer
+            Games = 0
             ' ctr11 walks the rows in step with this loop and is used instead of row. It must
             ' advance exactly once per team, at the end of the body.
             For Each row As DataRow In ParaDataSet.Tables(0).Rows
-                Dim Player_Query As String
-                Dim Player_Com As OracleCommand
-                Dim PlayerRdr As OracleDataReader
+                Dim Match_Query As String
+                Dim Match_Com As OracleCommand
+                Dim MatchRdr As OracleDataReader
                 Dim Query As String
                 Dim Com As OracleCommand
                 Dim Rdr As OracleDataReader
-                Player_Query = "Select Match.FNAME From MATCH  Where MATCH.WNAME=:tname1 OR MATCH.LNAME=:tname2"
-                Player_Com = New OracleCommand(Player_Query, con1)
+                Match_Query = "Select Match.FNAME From MATCH  Where MATCH.WNAME=:tname1 OR MATCH.LNAME=:tname2"
+                Match_Com = New OracleCommand(Match_Query, con1)
                 ' ODP.NET binds parameters by position by default, so each of the two placeholders
                 ' needs its own parameter, even though both carry the same team name.
-                Player_Com.Parameters.Add(New OracleParameter("tname1", ParaDataSet.Tables(0).Rows(ctr11)("TNAME")))
-                Player_Com.Parameters.Add(New OracleParameter("tname2", ParaDataSet.Tables(0).Rows(ctr11)("TNAME")))
-                PlayerRdr = Player_Com.ExecuteReader()
-                ' OnBench counts every MATCH row where this team is winner or loser. It is the
+                Match_Com.Parameters.Add(New OracleParameter("tname1", ParaDataSet.Tables(0).Rows(ctr11)("TNAME")))
+                Match_Com.Parameters.Add(New OracleParameter("tname2", ParaDataSet.Tables(0).Rows(ctr11)("TNAME")))
+                MatchRdr = Match_Com.ExecuteReader()
+                ' Games counts every MATCH row where this team is winner or loser. It is the
                 ' per-game divisor for both the home and away figures.
-                While PlayerRdr.Read()
-                    OnBench = OnBench + 1
+                While MatchRdr.Read()
+                    Games = Games + 1
                 End While
-                PlayerRdr.Close()
-                Player_Com.Dispose()
+                MatchRdr.Close()
+                Match_Com.Dispose()
                 ' Home games are matches whose FNAME equals the team's own FNAME. The away query
                 ' below differs only in using != here.
                 Query = "Select distinct Player.Pid,Perform.* From Perform,Match,Player,Team,Field Where Perform.Pid=Player.Pid AND Perform.FNAME=Match.FNAME ANd Perform.playdate=Match.playdate  AND Player.TNAME=Team.TNAME AND Team.FNAME=Match.FNAME AND Player.TNAME=:tname"
@@ -143,149 +143,149 @@ Public Class SortedTeam_Stats
                 Com.Parameters.Add(New OracleParameter("tname", ParaDataSet.Tables(0).Rows(ctr11)("TNAME")))
                 Rdr = Com.ExecuteReader()
                 While Rdr.Read()
-                    WPGHME = WPGHME + Rdr("FTM")
-                    Ctr1 = Ctr1 + Rdr("FTA")
-                    Ctr3 = Ctr3 + Rdr("THREEPTA")
-                    Ctr5 = Ctr5 + Rdr("THREEPTM")
-                    Ctr7 = Ctr7 + Rdr("FGA")
-                    Ctr9 = Ctr9 + Rdr("FGM")
-                    AstCtr = AstCtr + Rdr("AST")
+                    FTM = FTM + Rdr("FTM")
+                    FTA = FTA + Rdr("FTA")
+                    THREEPTA = THREEPTA + Rdr("THREEPTA")
+                    THREEPTM = THREEPTM + Rdr("THREEPTM")
+                    FGA = FGA + Rdr("FGA")
+                    FGM = FGM + Rdr("FGM")
+                    AST = AST + Rdr("AST")
                     ' Rebounds are counted as REB plus OREB.
-                    Ctr13 = Ctr13 + (Rdr("REB") + Rdr("OREB"))
-                    Ctr15 = Ctr15 + Rdr("BLK")
-                    Ctr17 = Ctr17 + Rdr("ST")
+                    REB = REB + (Rdr("REB") + Rdr("OREB"))
+                    BLK = BLK + Rdr("BLK")
+                    ST = ST + Rdr("ST")
                 End While
                 Rdr.Close()
                 Com.Dispose()
                 ' Points are rebuilt from made shots as FTM + 3*THREEPTM + 2*FGM. For example, 10
                 ' + 3*5 + 2*20 = 65.
-                PPGHME = ((WPGHME + (Ctr5 * 3) + (Ctr9 * 2)))
+                PTS = ((FTM + (THREEPTM * 3) + (FGM * 2)))
                 ' A zero total is written as 0 without dividing.
-                If PPGHME = 0 Then
+                If PTS = 0 Then
                     ParaDataSet.Tables(0).Rows(ctr11)("PPGHME") = 0
                 Else
                     ' The divisor is the number of matches counted above, not only home games.
                     ' Integer "/" in VB yields a Double, so 65 / 4 gives 16.25 rather than 16.
-                    ParaDataSet.Tables(0).Rows(ctr11)("PPGHME") = Math.Round(PPGHME / (OnBench), 2)
+                    ParaDataSet.Tables(0).Rows(ctr11)("PPGHME") = Math.Round(PTS / (Games), 2)
                 End If
-                If Ctr7 = 0 Then
+                If FGA = 0 Then
                     ParaDataSet.Tables(0).Rows(ctr11)("FG%HME") = 0
                 Else
                     ' Shooting percentages are fractions from 0 to 1 rounded to two places. For
                     ' example, 20 made of 45 attempted gives 0.44.
-                    ParaDataSet.Tables(0).Rows(ctr11)("FG%HME") = Math.Round(Ctr9 / Ctr7, 2)
+                    ParaDataSet.Tables(0).Rows(ctr11)("FG%HME") = Math.Round(FGM / FGA, 2)
                 End If
-                If Ctr3 = 0 Then
+                If THREEPTA = 0 Then
                     ParaDataSet.Tables(0).Rows(ctr11)("3PT%HME") = 0
                 Else
-                    ParaDataSet.Tables(0).Rows(ctr11)("3PT%HME") = Math.Round(Ctr5 / Ctr3, 2)
+                    ParaDataSet.Tables(0).Rows(ctr11)("3PT%HME") = Math.Round(THREEPTM / THREEPTA, 2)
                 End If
-                If Ctr1 = 0 Then
+                If FTA = 0 Then
                     ParaDataSet.Tables(0).Rows(ctr11)("FT%HME") = 0
                 Else
-                    ParaDataSet.Tables(0).Rows(ctr11)("FT%HME") = Math.Round(WPGHME / Ctr1, 2)
+                    ParaDataSet.Tables(0).Rows(ctr11)("FT%HME") = Math.Round(FTM / FTA, 2)
                 End If
-                If AstCtr = 0 Then
+                If AST = 0 Then
                     ParaDataSet.Tables(0).Rows(ctr11)("APGHME") = 0
                 Else
-                    ParaDataSet.Tables(0).Rows(ctr11)("APGHME") = Math.Round(AstCtr / OnBench, 2)
+                    ParaDataSet.Tables(0).Rows(ctr11)("APGHME") = Math.Round(AST / Games, 2)
                 End If
-                If Ctr13 = 0 Then
+                If REB = 0 Then
                     ParaDataSet.Tables(0).Rows(ctr11)("RPGHME") = 0
                 Else
-                    ParaDataSet.Tables(0).Rows(ctr11)("RPGHME") = Math.Round(Ctr13 / OnBench, 2)
+                    ParaDataSet.Tables(0).Rows(ctr11)("RPGHME") = Math.Round(REB / Games, 2)
                 End If
-                If Ctr15 = 0 Then
+                If BLK = 0 Then
                     ParaDataSet.Tables(0).Rows(ctr11)("BPGHME") = 0
                 Else
-                    ParaDataSet.Tables(0).Rows(ctr11)("BPGHME") = Math.Round(Ctr15 / OnBench, 2)
+                    ParaDataSet.Tables(0).Rows(ctr11)("BPGHME") = Math.Round(BLK / Games, 2)
                 End If
-                If Ctr17 = 0 Then
+                If ST = 0 Then
                     ParaDataSet.Tables(0).Rows(ctr11)("SPGHME") = 0
                 Else
-                    ParaDataSet.Tables(0).Rows(ctr11)("SPGHME") = Math.Round(Ctr17 / OnBench, 2)
+                    ParaDataSet.Tables(0).Rows(ctr11)("SPGHME") = Math.Round(ST / Games, 2)
                 End If
                 ' The totals are cleared so the away pass below starts from zero instead of adding
                 ' onto the home totals.
-                WPGHME = 0 : Ctr1 = 0 : Ctr3 = 0 : Ctr5 = 0 : Ctr7 = 0 : Ctr9 = 0 : AstCtr = 0
-                Ctr13 = 0 : Ctr15 = 0 : Ctr17 = 0 : PPGHME = 0
+                FTM = 0 : FTA = 0 : THREEPTA = 0 : THREEPTM = 0 : FGA = 0 : FGM = 0 : AST = 0
+                REB = 0 : BLK = 0 : ST = 0 : PTS = 0
 
-                Dim QquexyOpp As String
+                Dim QueryOpp As String
                 Dim ComOpp As OracleCommand
                 Dim RdrOpp As OracleDataReader
-                QquexyOpp = "Select distinct Player.Pid,Perform.* From Perform,Match,Player,Team,Field Where Perform.Pid=Player.Pid AND Perform.FNAME=Match.FNAME ANd Perform.playdate=Match.playdate  AND Player.TNAME=Team.TNAME AND Team.FNAME!=Match.FNAME AND Player.TNAME=:tname"
-                ComOpp = New OracleCommand(QquexyOpp, con1)
+                QueryOpp = "Select distinct Player.Pid,Perform.* From Perform,Match,Player,Team,Field Where Perform.Pid=Player.Pid AND Perform.FNAME=Match.FNAME ANd Perform.playdate=Match.playdate  AND Player.TNAME=Team.TNAME AND Team.FNAME!=Match.FNAME AND Player.TNAME=:tname"
+                ComOpp = New OracleCommand(QueryOpp, con1)
                 ComOpp.Parameters.Add(New OracleParameter("tname", ParaDataSet.Tables(0).Rows(ctr11)("TNAME")))
                 RdrOpp = ComOpp.ExecuteReader()
                 While RdrOpp.Read
-                    WPGHME = WPGHME + RdrOpp("FTM")
-                    Ctr1 = Ctr1 + RdrOpp("FTA")
-                    Ctr3 = Ctr3 + RdrOpp("THREEPTA")
-                    Ctr5 = Ctr5 + RdrOpp("THREEPTM")
-                    Ctr7 = Ctr7 + RdrOpp("FGA")
-                    Ctr9 = Ctr9 + RdrOpp("FGM")
-                    AstCtr = AstCtr + RdrOpp("AST")
-                    Ctr13 = Ctr13 + (RdrOpp("REB") + RdrOpp("OREB"))
-                    Ctr15 = Ctr15 + RdrOpp("BLK")
-                    Ctr17 = Ctr17 + RdrOpp("ST")
+                    FTM = FTM + RdrOpp("FTM")
+                    FTA = FTA + RdrOpp("FTA")
+                    THREEPTA = THREEPTA + RdrOpp("THREEPTA")
+                    THREEPTM = THREEPTM + RdrOpp("THREEPTM")
+                    FGA = FGA + RdrOpp("FGA")
+                    FGM = FGM + RdrOpp("FGM")
+                    AST = AST + RdrOpp("AST")
+                    REB = REB + (RdrOpp("REB") + RdrOpp("OREB"))
+                    BLK = BLK + RdrOpp("BLK")
+                    ST = ST + RdrOpp("ST")
                 End While
                 RdrOpp.Close()
                 ComOpp.Dispose()
-                PPGHME = (WPGHME + (Ctr5 * 3) + (Ctr9 * 2))
-                If PPGHME = 0 Then
+                PTS = (FTM + (THREEPTM * 3) + (FGM * 2))
+                If PTS = 0 Then
                     ParaDataSet.Tables(0).Rows(ctr11)("PPGOPP") = 0
                 Else
-                    ParaDataSet.Tables(0).Rows(ctr11)("PPGOPP") = Math.Round(PPGHME / OnBench, 2)
+                    ParaDataSet.Tables(0).Rows(ctr11)("PPGOPP") = Math.Round(PTS / Games, 2)
                 End If
                 ' This reads back the PPGHME and PPGOPP strings written above, so both must be set
                 ' first. VB converts them to numbers for the subtraction.
                 ParaDataSet.Tables(0).Rows(ctr11)("PPGDIFF") = Math.Round(ParaDataSet.Tables(0).Rows(ctr11)("PPGHME") - ParaDataSet.Tables(0).Rows(ctr11)("PPGOPP"), 2)
-                If Ctr7 = 0 Then
+                If FGA = 0 Then
                     ParaDataSet.Tables(0).Rows(ctr11)("FG%OPP") = 0
                 Else
-                    ParaDataSet.Tables(0).Rows(ctr11)("FG%OPP") = Math.Round(Ctr9 / Ctr7, 2)
+                    ParaDataSet.Tables(0).Rows(ctr11)("FG%OPP") = Math.Round(FGM / FGA, 2)
                 End If
-                If Ctr3 = 0 Then
+                If THREEPTA = 0 Then
                     ParaDataSet.Tables(0).Rows(ctr11)("3PT%OPP") = 0
                 Else
-                    ParaDataSet.Tables(0).Rows(ctr11)("3PT%OPP") = Math.Round(Ctr5 / Ctr3, 2)
+                    ParaDataSet.Tables(0).Rows(ctr11)("3PT%OPP") = Math.Round(THREEPTM / THREEPTA, 2)
                 End If
-                If Ctr1 = 0 Then
+                If FTA = 0 Then
                     ParaDataSet.Tables(0).Rows(ctr11)("FT%OPP") = 0
                 Else
-                    ParaDataSet.Tables(0).Rows(ctr11)("FT%OPP") = Math.Round(WPGHME / Ctr1, 2)
+                    ParaDataSet.Tables(0).Rows(ctr11)("FT%OPP") = Math.Round(FTM / FTA, 2)
                 End If
-                If AstCtr = 0 Then
+                If AST = 0 Then
                     ParaDataSet.Tables(0).Rows(ctr11)("APGOPP") = 0
                 Else
-                    ParaDataSet.Tables(0).Rows(ctr11)("APGOPP") = Math.Round(AstCtr / OnBench, 2)
+                    ParaDataSet.Tables(0).Rows(ctr11)("APGOPP") = Math.Round(AST / Games, 2)
                 End If
                 ' Unlike PPGDIFF, this difference is not rounded again.
                 ParaDataSet.Tables(0).Rows(ctr11)("APGDIFF") = ParaDataSet.Tables(0).Rows(ctr11)("APGHME") - ParaDataSet.Tables(0).Rows(ctr11)("APGOPP")
-                If Ctr13 = 0 Then
+                If REB = 0 Then
                     ParaDataSet.Tables(0).Rows(ctr11)("RPGOPP") = 0
                 Else
-                    ParaDataSet.Tables(0).Rows(ctr11)("RPGOPP") = Math.Round(Ctr13 / OnBench, 2)
+                    ParaDataSet.Tables(0).Rows(ctr11)("RPGOPP") = Math.Round(REB / Games, 2)
                 End If
                 ParaDataSet.Tables(0).Rows(ctr11)("RPGDIFF") = ParaDataSet.Tables(0).Rows(ctr11)("RPGHME") - ParaDataSet.Tables(0).Rows(ctr11)("RPGOPP")
-                If Ctr15 = 0 Then
+                If BLK = 0 Then
                     ParaDataSet.Tables(0).Rows(ctr11)("BPGOPP") = 0
                 Else
-                    ParaDataSet.Tables(0).Rows(ctr11)("BPGOPP") = Math.Round(Ctr15 / OnBench, 2)
+                    ParaDataSet.Tables(0).Rows(ctr11)("BPGOPP") = Math.Round(BLK / Games, 2)
                 End If
                 ParaDataSet.Tables(0).Rows(ctr11)("BPGDIFF") = ParaDataSet.Tables(0).Rows(ctr11)("BPGHME") - ParaDataSet.Tables(0).Rows(ctr11)("BPGOPP")
-                If Ctr17 = 0 Then
+                If ST = 0 Then
                     ParaDataSet.Tables(0).Rows(ctr11)("SPGOPP") = 0
                 Else
-                    ParaDataSet.Tables(0).Rows(ctr11)("SPGOPP") = Math.Round(Ctr17 / OnBench, 2)
+                    ParaDataSet.Tables(0).Rows(ctr11)("SPGOPP") = Math.Round(ST / Games, 2)
                 End If
                 ParaDataSet.Tables(0).Rows(ctr11)("SPGDIFF") = ParaDataSet.Tables(0).Rows(ctr11)("SPGHME") - ParaDataSet.Tables(0).Rows(ctr11)("SPGOPP")
-                ' OnBench and the totals are shared across loop passes, so they are cleared before
+                ' Games and the totals are shared across loop passes, so they are cleared before
                 ' the next team.
-                OnBench = 0
+                Games = 0
                 ctr11 = ctr11 + 1
-                WPGHME = 0 : Ctr1 = 0 : Ctr3 = 0 : Ctr5 = 0 : Ctr7 = 0 : Ctr9 = 0 : AstCtr = 0
-                Ctr13 = 0 : Ctr15 = 0 : Ctr17 = 0 : PPGHME = 0
+                FTM = 0 : FTA = 0 : THREEPTA = 0 : THREEPTM = 0 : FGA = 0 : FGM = 0 : AST = 0
+                REB = 0 : BLK = 0 : ST = 0 : PTS = 0
             Next row
             DataGrid1.DataSource = ParaDataSet
             DataGrid1.DataBind()
