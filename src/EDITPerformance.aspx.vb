@@ -81,7 +81,7 @@ Public Class EDITPerformance
         Dim playdate As TextBox = e.Item.Cells(13).Controls(0)
         Dim ftm As TextBox = e.Item.Cells(14).Controls(0)
         Dim fta As TextBox = e.Item.Cells(15).Controls(0)
-        Dim threepta2 As TextBox = e.Item.Cells(16).Controls(0)
+        Dim threepta As TextBox = e.Item.Cells(16).Controls(0)
         Dim threeptm As TextBox = e.Item.Cells(17).Controls(0)
         Dim fga As TextBox = e.Item.Cells(18).Controls(0)
         Dim fgm As TextBox = e.Item.Cells(19).Controls(0)
@@ -111,7 +111,7 @@ Public Class EDITPerformance
               "oreb =:oreb WHERE PLAYDATE=to_date(:playkey,'yyyy-mm-dd') AND RNAME = :rname"
 
         Response.Write(str)
-        Edit_Data(str, Left(playdate.Text, 10), ftm.Text, fta.Text, threepta2.Text, threeptm.Text,
+        Edit_Data(str, Left(playdate.Text, 10), ftm.Text, fta.Text, threepta.Text, threeptm.Text,
                   fga.Text, fgm.Text, pf.Text, blk.Text, st.Text, turnover.Text, ast.Text, reb.Text, oreb.Text,
                   Format(Me.DataGrid1.DataKeys(e.Item.ItemIndex), "yyyy-MM-dd"), rname.Text)
 
@@ -151,12 +151,12 @@ Public Class EDITPerformance
         conn.Close()
     End Sub
 
-    Private Sub DataGrid1_DeleteCommand(ByVal source As Object, ByVal H As System.Web.UI.WebControls.DataGridCommandEventArgs) Handles DataGrid1.DeleteCommand
-        Dim rname As TextBox = H.Item.Cells(11).Controls(0)
+    Private Sub DataGrid1_DeleteCommand(ByVal source As Object, ByVal e As System.Web.UI.WebControls.DataGridCommandEventArgs) Handles DataGrid1.DeleteCommand
+        Dim rname As TextBox = e.Item.Cells(11).Controls(0)
         Dim str As String
         str = "DELETE FROM PERFORM WHERE PLAYDATE=to_date(:playkey,'yyyy-mm-dd') AND RNAME = :rname"
         Response.Write(str)
-        Edit_Data(str, Format(Me.DataGrid1.DataKeys(H.Item.ItemIndex), "yyyy-MM-dd"), rname.Text)
+        Edit_Data(str, Format(Me.DataGrid1.DataKeys(e.Item.ItemIndex), "yyyy-MM-dd"), rname.Text)
         DataGrid1.EditItemIndex = -1
 
         Dim sqlcon As String = "Data Source=oradb.example;User Id=<db-user>;Password=<db-password>"
@@ -179,8 +179,7 @@ Public Class EDITPerformance
         Dim conn As New Oracle.DataAccess.Client.OracleConnection(sqlcon)
         Dim ocmd As Oracle.DataAccess.Client.OracleCommand
         conn.Open()
-        Dim cmdstr As String = SQLcmd
-        ocmd = New Oracle.DataAccess.Client.OracleCommand(cmdstr, conn)
+        ocmd = New Oracle.DataAccess.Client.OracleCommand(SQLcmd, conn)
         ocmd.ExecuteNonQuery()
         conn.Close()
     End Sub
