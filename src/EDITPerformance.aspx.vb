@@ -39,11 +39,11 @@ Public Class EDITPerformance
         Dim strSql As String = "Select * From Player, Perform Where Perform.Pid = Player.pid AND Player.PName = :pname"
         Dim oSelectAdapter As New Oracle.DataAccess.Client.OracleDataAdapter(strSql, conn)
         oSelectAdapter.SelectCommand.Parameters.Add(New Oracle.DataAccess.Client.OracleParameter("pname", player_name.Text))
-        Dim oSelectDataSet As New System.Data.DataTable
+        Dim oSelectDataTable As New System.Data.DataTable
 
-        oSelectAdapter.Fill(oSelectDataSet)
+        oSelectAdapter.Fill(oSelectDataTable)
         conn.Open()
-        DataGrid1.DataSource = oSelectDataSet
+        DataGrid1.DataSource = oSelectDataTable
         DataGrid1.DataBind()
         conn.Close()
     End Sub
@@ -65,11 +65,11 @@ Public Class EDITPerformance
         Dim strSql As String = "Select * From Player, Perform Where Perform.Pid = Player.pid AND Player.PName = :pname"
         Dim oSelectAdapter As New Oracle.DataAccess.Client.OracleDataAdapter(strSql, conn)
         oSelectAdapter.SelectCommand.Parameters.Add(New Oracle.DataAccess.Client.OracleParameter("pname", player_name.Text))
-        Dim oSelectDataSet As New System.Data.DataTable
+        Dim oSelectDataTable As New System.Data.DataTable
 
-        oSelectAdapter.Fill(oSelectDataSet)
+        oSelectAdapter.Fill(oSelectDataTable)
         conn.Open()
-        DataGrid1.DataSource = oSelectDataSet
+        DataGrid1.DataSource = oSelectDataTable
         DataGrid1.DataBind()
         conn.Close()
     End Sub
@@ -124,11 +124,11 @@ Public Class EDITPerformance
         Dim strSql As String = "Select * From Player, Perform  Where Perform.Pid = Player.pid AND Player.PName = :pname"
         Dim oSelectAdapter As New Oracle.DataAccess.Client.OracleDataAdapter(strSql, conn)
         oSelectAdapter.SelectCommand.Parameters.Add(New Oracle.DataAccess.Client.OracleParameter("pname", player_name.Text))
-        Dim oSelectDataSet As New System.Data.DataTable
+        Dim oSelectDataTable As New System.Data.DataTable
 
-        oSelectAdapter.Fill(oSelectDataSet)
+        oSelectAdapter.Fill(oSelectDataTable)
         conn.Open()
-        DataGrid1.DataSource = oSelectDataSet
+        DataGrid1.DataSource = oSelectDataTable
         DataGrid1.DataBind()
         conn.Close()
     End Sub
@@ -142,11 +142,11 @@ Public Class EDITPerformance
         Dim strSql As String = "Select * From Player, Perform Where Perform.Pid = Player.pid AND Player.PName = :pname"
         Dim oSelectAdapter As New Oracle.DataAccess.Client.OracleDataAdapter(strSql, conn)
         oSelectAdapter.SelectCommand.Parameters.Add(New Oracle.DataAccess.Client.OracleParameter("pname", player_name.Text))
-        Dim oSelectDataSet As New System.Data.DataTable
+        Dim oSelectDataTable As New System.Data.DataTable
 
-        oSelectAdapter.Fill(oSelectDataSet)
+        oSelectAdapter.Fill(oSelectDataTable)
         conn.Open()
-        DataGrid1.DataSource = oSelectDataSet
+        DataGrid1.DataSource = oSelectDataTable
         DataGrid1.DataBind()
         conn.Close()
     End Sub
@@ -166,11 +166,11 @@ Public Class EDITPerformance
         Dim strSql As String = "Select * From Player, Perform Where Perform.Pid = Player.pid AND Player.PName = :pname"
         Dim oSelectAdapter As New Oracle.DataAccess.Client.OracleDataAdapter(strSql, conn)
         oSelectAdapter.SelectCommand.Parameters.Add(New Oracle.DataAccess.Client.OracleParameter("pname", player_name.Text))
-        Dim oSelectDataSet As New System.Data.DataTable
+        Dim oSelectDataTable As New System.Data.DataTable
 
-        oSelectAdapter.Fill(oSelectDataSet)
+        oSelectAdapter.Fill(oSelectDataTable)
         conn.Open()
-        DataGrid1.DataSource = oSelectDataSet
+        DataGrid1.DataSource = oSelectDataTable
         DataGrid1.DataBind()
         conn.Close()
     End Sub

@@ -36,12 +36,12 @@ Public Class Player_profile
         Dim strSql As String = "Select * From Player where Pid = :pid "
         Dim oSelectAdapter As New Oracle.DataAccess.Client.OracleDataAdapter(strSql, conn)
         oSelectAdapter.SelectCommand.Parameters.Add(New Oracle.DataAccess.Client.OracleParameter("pid", pid & ""))
-        Dim oSelectDataSet As New System.Data.DataTable
+        Dim oSelectDataTable As New System.Data.DataTable
 
 
-        oSelectAdapter.Fill(oSelectDataSet)
+        oSelectAdapter.Fill(oSelectDataTable)
         conn.Open()
-        Datalist1.DataSource = oSelectDataSet
+        Datalist1.DataSource = oSelectDataTable
         Datalist1.DataBind()
         conn.Close()
     End Sub
