@@ -40,7 +40,7 @@ Public Class WebForm1
         If Not IsPostBack Then
 
             Dim strConn As String, objConn As OracleConnection
-            Dim myAdapter As OracleDataAdapter, myDataTable As DataSet, myDataView
+            Dim myAdapter As OracleDataAdapter, myDataSet As DataSet
             Dim mySql As String
             strConn = "Data Source=cudbsid;User Id=db_09;Password=<password>"
             objConn = New OracleConnection
@@ -50,16 +50,15 @@ Public Class WebForm1
             mySql = "Select * From MATCH"
             myAdapter = New OracleDataAdapter(mySql, objConn)
 
-            myDataTable = New DataSet
-            myAdapter.Fill(myDataTable)
+            myDataSet = New DataSet
+            myAdapter.Fill(myDataSet)
             objConn.Open()
 
-            DropDownList1.DataSource = myDataTable
             ' Text and value are both a playdate of MATCH, each date once however many matches
             ' share it.
-            DropDownList1.DataSource = myDataTable.Tables(0).DefaultView.ToTable(True, "PLAYDATE")
-            DropDownList1.DataTextField = myDataTable.Tables(0).Columns("playdate").ColumnName.ToString
-            DropDownList1.DataValueField = myDataTable.Tables(0).Columns("playdate").ColumnName.ToString
+            DropDownList1.DataSource = myDataSet.Tables(0).DefaultView.ToTable(True, "PLAYDATE")
+            DropDownList1.DataTextField = myDataSet.Tables(0).Columns("playdate").ColumnName
+            DropDownList1.DataValueField = myDataSet.Tables(0).Columns("playdate").ColumnName
             DropDownList1.DataBind()
             objConn.Close()
         End If
