@@ -38,7 +38,7 @@ Public Class EditPLAYER
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         Dim strConn As String, objConn As OracleConnection
-        Dim myAdapter As OracleDataAdapter, myDataTable, myDataView
+        Dim myAdapter As OracleDataAdapter, myDataTable As DataTable
         strConn = "Data Source=cudbsid;User Id=db_09;Password=<password>"
         objConn = New OracleConnection
         objConn.ConnectionString = strConn
@@ -73,7 +73,7 @@ Public Class EditPLAYER
         DataGrid1.DataBind()
 
         Dim strConn As String, objConn As OracleConnection
-        Dim myAdapter As OracleDataAdapter, myDataTable, myDataView
+        Dim myAdapter As OracleDataAdapter, myDataTable As DataTable
         strConn = "Data Source=cudbsid;User Id=db_09;Password=<password>"
         objConn = New OracleConnection
         objConn.ConnectionString = strConn
@@ -128,7 +128,7 @@ Public Class EditPLAYER
 
 
         Dim strConn As String, objConn As OracleConnection
-        Dim myAdapter As OracleDataAdapter, myDataTable, myDataView
+        Dim myAdapter As OracleDataAdapter, myDataTable As DataTable
         strConn = "Data Source=cudbsid;User Id=db_09;Password=<password>"
         objConn = New OracleConnection
         objConn.ConnectionString = strConn
@@ -153,7 +153,7 @@ Public Class EditPLAYER
         DataGrid1.EditItemIndex = -1
 
         Dim strConn As String, objConn As OracleConnection
-        Dim myAdapter As OracleDataAdapter, myDataTable, myDataView
+        Dim myAdapter As OracleDataAdapter, myDataTable As DataTable
         strConn = "Data Source=cudbsid;User Id=db_09;Password=<password>"
         objConn = New OracleConnection
         objConn.ConnectionString = strConn
@@ -184,7 +184,7 @@ Public Class EditPLAYER
 
 
         Dim strConn As String, objConn As OracleConnection
-        Dim myAdapter As OracleDataAdapter, myDataTable, myDataView
+        Dim myAdapter As OracleDataAdapter, myDataTable As DataTable
         strConn = "Data Source=cudbsid;User Id=db_09;Password=<password>"
         objConn = New OracleConnection
         objConn.ConnectionString = strConn
