@@ -94,7 +94,6 @@ Public Class ScoreBox
         ' The playdate value must be text in yyyy-mm-dd form, or Oracle raises an error while the
         ' data is filled.
         selPerform = selPerform + " AND Perform.playdate=to_date(:playdate,'yyyy-mm-dd')"
-        dstPerfrom = New DataSet
         ' Parameters are given in placeholder order, fname then playdate, because ODP.NET binds by
         ' position unless BindByName is set.
         dstPerfrom = Create_dataset(selPerform, "Perform", New OracleParameter("fname", FNAME), New OracleParameter("playdate", PLAYDATE))
@@ -184,7 +183,6 @@ Public Class ScoreBox
         ' Same query as the winner's, except Match.LNAME selects the losing team.
         selPerform2 = "Select Perform.*,Player.PNAME,Player.TNAME From Perform,Match,Player Where Perform.Pid=Player.Pid AND Player.TNAME = Match.LNAME AND Perform.FNAME = Match.FNAME AND Perform.playdate = Match.playdate AND Perform.FNAME = :fname"
         selPerform2 = selPerform2 + " AND Perform.playdate=to_date(:playdate,'yyyy-mm-dd')"
-        dstPerfrom2 = New DataSet
         dstPerfrom2 = Create_dataset(selPerform2, "Perform", New OracleParameter("fname", FNAME), New OracleParameter("playdate", PLAYDATE))
         Dim NewColumn2 As DataColumn
         Dim NewRow2 As DataRow

@@ -54,11 +54,11 @@ Public Class SortedTeam_Stats
             FTM = 0 : FTA = 0 : THREEPTM = 0 : THREEPTA = 0 : FGM = 0 : FGA = 0
             AST = 0 : REB = 0 : BLK = 0 : ST = 0 : PTS = 0 : ctr11 = 0
             Dim TCommand As String = "Select TNAME From Team"
-            Dim ParaDataSet As New DataSet
+            Dim ParaDataSet As DataSet
             ' The team list comes through its own connection in Create_dataset, separate from the
             ' wsclient connection used for the per-team queries.
             ParaDataSet = Create_dataset(TCommand, "Team")
-            Dim con1 As New OracleConnection
+            Dim con1 As OracleConnection
             ' A DataColumn created with only a name is typed String, so every computed figure is
             ' stored as text.
             Dim HomeGdc As DataColumn = New DataColumn("PPGHME")

@@ -48,14 +48,13 @@ Public Class WebForm2
             Dim sqll As String
             Dim Game As Integer
             Dim reader As OracleDataReader
-            ds = New DataSet
             ds = Create_dataset(sql, "Perform")
             Dim dcGame As New DataColumn("Game")
             ds.Tables(0).Columns.Add(dcGame)
             Dim dcEFF As New DataColumn("EFF", GetType(Double))
             ds.Tables(0).Columns.Add(dcEFF)
 
-            Dim cn As New OracleConnection
+            Dim cn As OracleConnection
             Try
                 wsclient.OpenConnection("db_09", "<password>", "cudbsid")
                 cn = wsclient.Connection

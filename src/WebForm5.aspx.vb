@@ -47,7 +47,7 @@ Public Class WebForm5
 
     Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim selField As String
-        Dim myConnection As New OracleConnection()
+        Dim myConnection As OracleConnection
         ' The courts are listed on the first request; a postback keeps them through view state.
         If IsPostBack Then Exit Sub
         Try

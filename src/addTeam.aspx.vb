@@ -22,7 +22,7 @@ Public Class addTeam
 
 #End Region
     Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Dim conn As New Oracle.DataAccess.Client.OracleConnection()
+        Dim conn As Oracle.DataAccess.Client.OracleConnection
         Dim cmd As Oracle.DataAccess.Client.OracleCommand
         Dim dr As Oracle.DataAccess.Client.OracleDataReader
         ' The lists are filled on the first request; a postback keeps them through view state.

@@ -51,7 +51,7 @@ Public Class addplayer
 #End Region
 
     Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Dim mycnn As OracleConnection = New OracleConnection()
+        Dim mycnn As OracleConnection
         Try
             wsclient.OpenConnection("<user>", "<password>", "cudbsid")
             mycnn = wsclient.Connection()
