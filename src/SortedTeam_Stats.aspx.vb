@@ -159,14 +159,14 @@ Public Class SortedTeam_Stats
                 Com.Dispose()
                 ' Points are rebuilt from made shots as FTM + 3*THREEPTM + 2*FGM. For example, 10
                 ' + 3*5 + 2*20 = 65.
-                PTS = ((FTM + (THREEPTM * 3) + (FGM * 2)))
+                PTS = FTM + THREEPTM * 3 + FGM * 2
                 ' A zero total is written as 0 without dividing.
                 If PTS = 0 Then
                     ParaDataSet.Tables(0).Rows(ctr11)("PPGHME") = 0
                 Else
                     ' The divisor is the number of matches counted above, not only home games.
                     ' Integer "/" in VB yields a Double, so 65 / 4 gives 16.25 rather than 16.
-                    ParaDataSet.Tables(0).Rows(ctr11)("PPGHME") = Math.Round(PTS / (Games), 2)
+                    ParaDataSet.Tables(0).Rows(ctr11)("PPGHME") = Math.Round(PTS / Games, 2)
                 End If
                 If FGA = 0 Then
                     ParaDataSet.Tables(0).Rows(ctr11)("FG%HME") = 0
@@ -231,7 +231,7 @@ Public Class SortedTeam_Stats
                 End While
                 RdrOpp.Close()
                 ComOpp.Dispose()
-                PTS = (FTM + (THREEPTM * 3) + (FGM * 2))
+                PTS = FTM + THREEPTM * 3 + FGM * 2
                 If PTS = 0 Then
                     ParaDataSet.Tables(0).Rows(ctr11)("PPGOPP") = 0
                 Else
