@@ -45,7 +45,7 @@ Public Class WebForm2
             Dim EFF As Integer = 0
             Dim sql As String = "Select Player.Pid,Player.PNAME,Player.TNAME  From  Player "
             Dim ds As DataSet
-            Dim sqll As String
+            Dim sqlPerform As String
             Dim Game As Integer
             Dim reader As OracleDataReader
             ds = Create_dataset(sql, "Perform")
@@ -65,8 +65,8 @@ Public Class WebForm2
 
             For Each dr As DataRow In ds.Tables(0).Rows
                 Game = 0
-                sqll = "Select * From Perform Where Pid=:Pid"
-                Dim cmd As New OracleCommand(sqll, cn)
+                sqlPerform = "Select * From Perform Where Pid=:Pid"
+                Dim cmd As New OracleCommand(sqlPerform, cn)
                 cmd.Parameters.Add("Pid", ds.Tables(0).Rows(i)("Pid"))
                 reader = cmd.ExecuteReader()
                 While reader.Read()
