@@ -27,7 +27,7 @@ Public Class admin_login
     End Sub
 
     Private Sub login_btn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles login_btn.Click
-        ' - Add admin_pwd, varify both account & pwd
+        ' Both the account and the password must match.
         Dim admin As String = TextBox1.Text
         Dim admin_pwd As String = TextBox2.Text
 
